@@ -95,7 +95,8 @@ Public Class frmMain
 
     Private Sub btnDownload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.Click
         Me.Hide()
-        callDownload()
+        frmPortSetting = New frmPort
+        frmPortSetting.CheckPort()
     End Sub
 
     Private Sub callDownload()

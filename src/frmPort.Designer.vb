@@ -78,6 +78,7 @@ Partial Class frmPort
         'cbBaudRate
         '
         Me.cbBaudRate.FormattingEnabled = True
+        Me.cbBaudRate.Items.AddRange(New Object() {"1200", "2400", "4800", "9600", "19200", "38400", "57600", "115200"})
         Me.cbBaudRate.Location = New System.Drawing.Point(108, 68)
         Me.cbBaudRate.Name = "cbBaudRate"
         Me.cbBaudRate.Size = New System.Drawing.Size(121, 23)

@@ -15,6 +15,8 @@ Public Class Instrument
     Public Model As Integer = 930
     Public Version As Integer = 292
     Public Build As Integer = 1
+    Public VM1000 As Boolean
+    Public FixedSpeed As Boolean
     Public Twin As Boolean
     Public EngineCelsius As Boolean
     Public OatCelsius As Boolean
@@ -26,9 +28,9 @@ Public Class Instrument
                                                     MARK_LEAN_START, MARK_LEAN_END}
 
     ''' <summary>
-    ''' Reads the options (--id ID, --model N, --version N in hundredths, --build N, --twin,
-    ''' --engine-c, --oat-c, --fuel GALLON|POUND|LITER|KILOGRAM) and the flight files; returns
-    ''' the arguments it does not know, in order.
+    ''' Reads the options (--id ID, --model N, --vm1000, --fixed-speed, --version N in hundredths,
+    ''' --build N, --twin, --engine-c, --oat-c, --fuel GALLON|POUND|LITER|KILOGRAM) and the flight
+    ''' files; returns the arguments it does not know, in order.
     ''' </summary>
     Public Function Configure(ByVal args() As String) As List(Of String)
         Dim rest As New List(Of String)
@@ -39,6 +41,8 @@ Public Class Instrument
                 Case "--model" : i += 1 : Model = CInt(args(i))
                 Case "--version" : i += 1 : Version = CInt(args(i))
                 Case "--build" : i += 1 : Build = CInt(args(i))
+                Case "--vm1000" : VM1000 = True
+                Case "--fixed-speed" : FixedSpeed = True
                 Case "--twin" : Twin = True
                 Case "--engine-c" : EngineCelsius = True
                 Case "--oat-c" : OatCelsius = True

@@ -62,6 +62,16 @@ Friend Module Helpers
         Return text.IndexOf(vbLf, text.IndexOf("$L,")) + 1
     End Function
 
+    Friend Function Run(ByVal command As String, ByVal args As String, Optional ByVal display As String = Nothing) As String
+        Dim start As New ProcessStartInfo(command, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        If display IsNot Nothing Then start.EnvironmentVariables("DISPLAY") = display
+        Using p As Process = Process.Start(start)
+            Dim output As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return output.Trim()
+        End Using
+    End Function
+
     Friend Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().LastOrDefault()
     End Function

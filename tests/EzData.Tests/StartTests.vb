@@ -19,7 +19,7 @@ Public Class StartTests
         Dim archive As String = MakeArchive("", SingleFlight)
         Using app As New EzSaveProcess(archive)
             Dim list As String = app.Window("View file")
-            Assert.Equal("View file - """ & archive & """", EzSaveProcess.Run("xdotool", "getwindowname " & list))
+            Assert.Equal("View file - """ & archive & """", app.Name(list))
 
             app.Click(list, 277, 412, 560, 440)
             Assert.NotNull(app.Window("^EzSave$"))
