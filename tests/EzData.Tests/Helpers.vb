@@ -9,7 +9,7 @@ Imports EdmStandIn
 ''' </summary>
 Friend Module Helpers
 
-    ''' <summary>Flight 1: a single engine's flight with marks, a repeated row and a change down.</summary>
+    ''' <summary>A single engine's flight with marks, repeated rows and changes down.</summary>
     Friend ReadOnly SingleFlight() As String = {
         "TIME,E1,E2,C1,OAT,FF,MARK",
         "06/15/2009 10:23:00,1350,1360,380,20,125,",
@@ -18,7 +18,7 @@ Friend Module Helpers
         "06/15/2009 10:23:18,1352,1358,381,20,124,X",
         "06/15/2009 10:23:24,1340,1362,379,-5,110,["}
 
-    ''' <summary>Flight 2: a twin's flight.</summary>
+    ''' <summary>A twin's flight.</summary>
     Friend ReadOnly TwinFlight() As String = {
         "TIME,LE1,RE1,BAT,MARK",
         "07/01/2010 08:00:00,1200,1210,140,<",
