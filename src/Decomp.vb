@@ -28,7 +28,8 @@ Public Class Decomp
     ' -1 until OpenFlight succeeds; then 0 for the titles, n for row n - 1.
     Private nextRecord As Integer = -1
 
-    Private Shared ReadOnly MarkText() As String = {MARK_NONE, MARK_MARK, MARK_RICH_START, MARK_RICH_END, _
+    ''' <summary>The text of each MARK value, in MARK order.</summary>
+    Friend Shared ReadOnly MarkText() As String = {MARK_NONE, MARK_MARK, MARK_RICH_START, MARK_RICH_END, _
                                                     MARK_LEAN_START, MARK_LEAN_END}
 
     Public Sub SelectFile(ByVal fileName As String)

@@ -24,9 +24,6 @@ Public Class Instrument
     Public ReadOnly FlightNumbers As New List(Of Integer)
     Public ReadOnly FlightLines As New List(Of String())
 
-    Private Shared ReadOnly MarkText() As String = {MARK_NONE, MARK_MARK, MARK_RICH_START, MARK_RICH_END, _
-                                                    MARK_LEAN_START, MARK_LEAN_END}
-
     ''' <summary>
     ''' Reads the options (--id ID, --model N, --vm1000, --fixed-speed, --version N in hundredths,
     ''' --build N, --twin, --engine-c, --oat-c, --fuel GALLON|POUND|LITER|KILOGRAM) and the flight
@@ -114,7 +111,7 @@ Public Class Instrument
             times.Add(DateTime.ParseExact(fields(0), "MM/dd/yyyy HH:mm:ss", CultureInfo.InvariantCulture))
             For c = 1 To columns.Length - 1
                 If channels(c - 1) = markIndex Then
-                    values(markIndex) = Array.IndexOf(MarkText, fields(c))
+                    values(markIndex) = Array.IndexOf(Decomp.MarkText, fields(c))
                 Else
                     values(channels(c - 1)) = CInt(fields(c))
                 End If
