@@ -30,6 +30,7 @@ Public Class frmDownload700
         If SerialPort1.IsOpen Then
             SerialPort1.Close()
         End If
+        If dataFile IsNot Nothing Then dataFile.Close()
     End Sub
 
     Private Sub frmDownload700_Load(sender As Object, e As EventArgs) Handles Me.Load
@@ -75,13 +76,20 @@ Public Class frmDownload700
         lstStatus.Size = New System.Drawing.Size(526, 178)
         lstStatus.Visible = True
         btnCancel.Visible = True
+        btnStart.Enabled = False
 
         ' open the FileStream and BinaryWriter to save received data
         dataFile = New FileStream(jpiFile, FileMode.Create, FileAccess.Write)
         dataBinaryWriter = New BinaryWriter(dataFile)
 
         ' Open the serial port
-        SerialPort1.Open()
+        Try
+            SerialPort1.Open()
+        Catch ex As Exception
+            dataFile.Close()
+            MessageBox.Show(ex.Message, "EzSave")
+            Exit Sub
+        End Try
         ' Bytes left in the port buffers from before Start would otherwise end up at the head of
         ' the file.
         SerialPort1.DiscardOutBuffer()
@@ -109,10 +117,10 @@ Public Class frmDownload700
     End Sub
 
     ''' <summary>
-    ''' Runs on the serial port's worker thread, so the list box is updated through Invoke and
+    ''' Runs on the serial port's worker thread, so the list box is updated through BeginInvoke and
     ''' completion is only signalled through doneTransfer, which Timer1 polls on the UI thread.
     ''' </summary>
-    Private Sub comport_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
+    Private Sub comport_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs)
 
         Try
             'This method will be called when there is data waiting in the port's buffer
@@ -134,7 +142,7 @@ Public Class frmDownload700
             byteCount += byteReceivedLength
 
             ' To modify the UI, invokes a delegate to update
-            lstStatus.Invoke(New MethodInvoker(AddressOf DisplayBytes))
+            lstStatus.BeginInvoke(New MethodInvoker(AddressOf DisplayBytes))
 
             ' The decoded text is used only to look for EndString; the file receives the raw
             ' bytes.
@@ -195,6 +203,8 @@ Public Class frmDownload700
 
     Private Sub CloseSaveDataFile()
 
+        ' close the port first, so that no more bytes are written to the closed FileStream
+        If SerialPort1.IsOpen Then SerialPort1.Close()
         ' close FileStream
         dataFile.Close()
         dataBinaryWriter.Close()

@@ -81,6 +81,7 @@ Public Class frmDownload900
 
 
         If SerialPort1.IsOpen() = True Then SerialPort1.Close()
+        If dataFile IsNot Nothing Then dataFile.Close()
 
     End Sub
 
@@ -168,7 +169,13 @@ Public Class frmDownload900
                               FileAccess.Write)
         dataBinaryWriter = New BinaryWriter(dataFile)
 
-        SerialPort1.Open()
+        Try
+            SerialPort1.Open()
+        Catch ex As Exception
+            dataFile.Close()
+            MessageBox.Show(ex.Message, "EzSave")
+            Exit Sub
+        End Try
 
         '-------------------------------------
         'Clear com port output/input buffers
@@ -218,8 +225,7 @@ Public Class frmDownload900
     '   DATA RECEIVED EVENT
     '========================================================================
     Private Sub comport_DataReceived(ByVal sender As Object, _
-                                   ByVal e As IO.Ports.SerialDataReceivedEventArgs) _
-                                   Handles SerialPort1.DataReceived
+                                   ByVal e As IO.Ports.SerialDataReceivedEventArgs)
         Try
             '--------------------------------------------------
             'the event is raised even if there's only 1 byte
@@ -248,7 +254,7 @@ Public Class frmDownload900
 
 
             'display status of received bytes
-            lstStatus.Invoke(New MethodInvoker(AddressOf DisplayBytes))
+            lstStatus.BeginInvoke(New MethodInvoker(AddressOf DisplayBytes))
 
             'read data from device
             dataString &= Encoding.UTF8.GetString(dataByte)
@@ -321,6 +327,8 @@ Public Class frmDownload900
     ''' SaveDataFile reads telveriaFile.
     ''' </summary>
     Private Sub CloseSaveDataFile()
+        ' The port is closed first, so that no more bytes are written to the closed file.
+        If SerialPort1.IsOpen Then SerialPort1.Close()
         dataFile.Close()
         dataBinaryWriter.Close()
 
@@ -465,7 +473,7 @@ Public Class frmDownload900
 
             End If 'were we able to open a connection
 
-        Catch ex As System.AccessViolationException
+        Catch ex As System.UnauthorizedAccessException
             MessageBox.Show(port.PortName & " is not available")
 
         Catch ex As Exception  'an exception also returns false

@@ -99,17 +99,16 @@ Public Class frmPort
             SerialPort1.Close()
         End If
 
-        'Find the right port
-        SerialPort1.PortName = port
-        SerialPort1.BaudRate = "19200"
-        SerialPort1.Open()
-        ' Clearing both buffers means only the reply to this carriage return is read.
-        SerialPort1.DiscardInBuffer()
-        SerialPort1.DiscardOutBuffer()
-        SerialPort1.Write(vbCr)
-        Thread.Sleep(100)
-
         Try
+            'Find the right port
+            SerialPort1.PortName = port
+            SerialPort1.BaudRate = "19200"
+            SerialPort1.Open()
+            ' Clearing both buffers means only the reply to this carriage return is read.
+            SerialPort1.DiscardInBuffer()
+            SerialPort1.DiscardOutBuffer()
+            SerialPort1.Write(vbCr)
+            Thread.Sleep(100)
 
             result = SerialPort1.ReadExisting()
             ' Any "?" in the reply to a bare carriage return counts as an instrument. detectedEDM

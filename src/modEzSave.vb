@@ -332,23 +332,29 @@ Module modEzSave
 
     ''' <summary>
     ''' Returns the trimmed text between the first comma and the first "*" on the first line
-    ''' containing "$U,", e.g. "$U, ABC*" gives "ABC". Returns Nothing if no such line exists.
+    ''' containing "$U,", e.g. "$U, ABC*" gives "ABC". Returns Nothing if no such line exists,
+    ''' that line has no "*", or the file cannot be read to it.
     ''' </summary>
     Private Function FindUserID(ByVal fileName As String)
         Dim handle As Integer = FreeFile()
         Dim line As String = Nothing
         Dim userID As String = Nothing
         FileOpen(handle, fileName, OpenMode.Input, OpenAccess.Read)
-        Do While Not EOF(handle)
-            line = LineInput(handle)
-            If line.IndexOf("$U,") <> -1 Then
-                Dim start As Integer = line.IndexOf(",")
-                Dim theEnd As Integer = line.IndexOf("*")
-                userID = Trim(line.Substring(start + 1, theEnd - start - 1))
-                Exit Do
-            End If
-        Loop
-        FileClose(handle)
+        Try
+            Do While Not EOF(handle)
+                line = LineInput(handle)
+                If line.IndexOf("$U,") <> -1 Then
+                    Dim start As Integer = line.IndexOf(",")
+                    Dim theEnd As Integer = line.IndexOf("*")
+                    userID = Trim(line.Substring(start + 1, theEnd - start - 1))
+                    Exit Do
+                End If
+            Loop
+        Catch ex As Exception
+            ' A "$U," line with no "*", or a read that fails, gives no user ID.
+        Finally
+            FileClose(handle)
+        End Try
         Return userID
     End Function
 

@@ -8,7 +8,8 @@ Imports System.IO.Ports
 ''' by CR: "$V" with its type, version and build; "$DBP" and a letter of frmDownload900.BRate with
 ''' "$DBA" and that letter, and then takes that rate; "$DN" with a dump of the flights it has not
 ''' sent yet; "$DA" with a dump of all its flights; a bare CR, or a command it does not know, with
-''' "?". With --fixed-speed it does not know "$DBP" and keeps 19200.
+''' "?". With --fixed-speed it does not know "$DBP" and keeps 19200. It sends no faster than
+''' its line's rate.
 ''' </summary>
 Public Class SerialLine
 
@@ -70,8 +71,13 @@ Public Class SerialLine
         Send(Text.Encoding.ASCII.GetBytes(reply))
     End Sub
 
+    ''' <summary>Sends at the line's rate, ten bits a byte, as a real line does.</summary>
     Private Sub Send(ByVal bytes() As Byte)
-        port.Write(bytes, 0, bytes.Length)
+        For start As Integer = 0 To bytes.Length - 1 Step 64
+            Dim count As Integer = Math.Min(64, bytes.Length - start)
+            port.Write(bytes, start, count)
+            Threading.Thread.Sleep(count * 10000 \ port.BaudRate)
+        Next
     End Sub
 
 End Class

@@ -19,6 +19,7 @@ Public Class DownloadJobTests
     ''' <summary>The main menu has started (which takes the test host's arguments for an archive).</summary>
     Public Sub New()
         main.Show()
+        dialogs.Messages.Clear()
         folderString = NewFolder()
         frmDspFlt = Nothing
     End Sub
@@ -64,8 +65,8 @@ Public Class DownloadJobTests
     End Sub
 
     <Fact>
-    Public Sub DetectionWithNothingAnsweringOffersThePortAndRateAndCancelGoesBack()
-        Using New InstrumentOnLine("--model 700")
+    Public Sub DetectionWithNothingAnsweringOrAPortDeniedOffersThePortAndRateAndCancelGoesBack()
+        Using edm As New InstrumentOnLine("--model 700")
             main.btnDownload.PerformClick()
             Assert.True(frmPortSetting.Visible AndAlso frmPortSetting.gbSet.Visible)
             Assert.Equal({InstrumentOnLine.Port}, frmPortSetting.cbPort.Items.Cast(Of String)())
@@ -74,6 +75,11 @@ Public Class DownloadJobTests
 
             frmPortSetting.btnCancel.PerformClick()
             Assert.True(main.Visible)
+
+            edm.Deny()
+            main.btnDownload.PerformClick()
+            Assert.True(frmPortSetting.Visible AndAlso frmPortSetting.gbSet.Visible)
+            Assert.Equal(Cursors.Default, frmPortSetting.Cursor)
         End Using
     End Sub
 
@@ -88,27 +94,78 @@ Public Class DownloadJobTests
             Assert.Equal("Prot Name: /dev/ttyS0 - Baud Rate: 9600", download.Text)
 
             download.btnStart.PerformClick()
+            download.btnStart.PerformClick()
             edm.TapStep()
             Assert.Equal({"Flight #1 - 0.50 Hours 6 sec 06/15/2009 10:00:00"}, OpenedList("N700", ""))
             Assert.Contains("1000 bytes received.", download.lstStatus.Items.Cast(Of String)())
         End Using
     End Sub
 
+    ''' <summary>The download file can be made anew, as the next download makes it.</summary>
+    Private Shared Sub Recreate(ByVal name As String)
+        File.Open(Path.Combine(Application.StartupPath, name), FileMode.Create, FileAccess.Write).Dispose()
+    End Sub
+
     <Fact>
-    Public Sub Edm700CancelBeforeAnyDataAndBackToMainReturnToTheMenu()
-        Using New InstrumentOnLine("--model 700")
-            main.btnDownload.PerformClick()
-            frmPortSetting.btnContinue.PerformClick()
-            OpenForm(Of frmDownload700)().btnBacktoMain.PerformClick()
+    Public Sub Edm700CancelBackToMainClosingOrAPortDeniedLeaveWithoutErrorAndReleaseTheFile()
+        Using edm As New InstrumentOnLine("--model 700", LongFlight())
+            Dim startScreen As Func(Of frmDownload700) = Function()
+                                                             main.Show()
+                                                             main.btnDownload.PerformClick()
+                                                             frmPortSetting.btnContinue.PerformClick()
+                                                             Return OpenForm(Of frmDownload700)()
+                                                         End Function
+            startScreen().btnBacktoMain.PerformClick()
             Assert.True(main.Visible)
 
-            main.btnDownload.PerformClick()
-            frmPortSetting.btnContinue.PerformClick()
-            Dim download As frmDownload700 = OpenForm(Of frmDownload700)()
+            Dim download As frmDownload700 = startScreen()
             download.btnStart.PerformClick()
             download.btnCancel.PerformClick()
             Assert.True(main.Visible)
             Assert.Empty(Directory.GetFileSystemEntries(folderString))
+
+            ' Cancel, and the title bar's close, while the instrument still sends.
+            For Each leave As Action(Of frmDownload700) In {Sub(d As frmDownload700) d.btnCancel.PerformClick(), Sub(d As frmDownload700) d.Close()}
+                download = startScreen()
+                download.btnStart.PerformClick()
+                edm.TapStep()
+                Assert.True(WaitFor(Function() download.lstStatus.Items.Contains("1000 bytes received.")))
+                leave(download)
+                WaitFor(Function() False, 2)
+            Next
+            Assert.Equal({"Data was saved in the file: " & Path.Combine(folderString, "N12345", today & ".TELVERIA")}, dialogs.Messages)
+
+            download = startScreen()
+            edm.Deny()
+            download.btnStart.PerformClick()
+            Assert.Equal("Permission denied", dialogs.Messages.Last())
+            Recreate("data.jpi")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Edm900CancelOrClosingWhileItSendsOrAPortDeniedLeaveWithoutErrorAndReleaseTheFile()
+        Using edm As New InstrumentOnLine("--model 930", LongFlight())
+            For Each leave As Action(Of frmDownload900) In {Sub(d As frmDownload900) d.btnCancel.PerformClick(), Sub(d As frmDownload900) d.Close()}
+                main.Show()
+                main.btnDownload.PerformClick()
+                Dim download As frmDownload900 = OpenForm(Of frmDownload900)()
+                download.chbNegotiate.Checked = False
+                download.btnALL.PerformClick()
+                Assert.True(WaitFor(Function() download.lstStatus.Items.Contains("Received 1000 bytes.")))
+                leave(download)
+                WaitFor(Function() False, 2)
+            Next
+            Assert.Equal({"Data was saved in the file: " & Path.Combine(folderString, "N12345", today & ".TELVERIA")}, dialogs.Messages)
+
+            main.Show()
+            main.btnDownload.PerformClick()
+            edm.Deny()
+            Dim denied As frmDownload900 = OpenForm(Of frmDownload900)()
+            denied.chbNegotiate.Checked = False
+            denied.btnALL.PerformClick()
+            Assert.Equal("Permission denied", dialogs.Messages.Last())
+            Recreate("data.telveria")
         End Using
     End Sub
 
@@ -162,13 +219,17 @@ Public Class DownloadJobTests
     <Fact>
     Public Sub SaveDataFileFilesPerAircraftUnderADailyNameAndRefusesTheRest()
         Dim noUser As String = Path.Combine(NewFolder(), "data.telveria")
+        Dim noEnd As String = Path.Combine(NewFolder(), "data.telveria")
         File.WriteAllText(noUser, "$C,930,0,0,292*40" & vbCrLf)
+        File.WriteAllText(noEnd, "$U,N1" & vbCrLf)
         For Each suffix As String In {"", "A", "B"}
             Dim dump As String = MakeArchive("--id N1", SingleFlight)
             Assert.Equal(Path.Combine(folderString, "N1", today & suffix & ".TELVERIA"), SaveDataFile(dump))
             Assert.False(File.Exists(dump))
         Next
         Assert.Null(SaveDataFile(noUser))
+        Assert.Null(SaveDataFile(noEnd))
+        File.WriteAllText(noEnd, "")
         Assert.Null(SaveDataFile(MakeArchive("--id ../N2", SingleFlight)))
         Assert.Equal({Path.Combine(folderString, "N1")}, Directory.GetFileSystemEntries(folderString))
         Assert.False(Directory.Exists(Path.Combine(folderString, "..", "N2")))

@@ -31,10 +31,15 @@ Friend Class InstrumentOnLine
         edm.StandardInput.WriteLine("STEP")
     End Sub
 
+    ''' <summary>From now on the port is there but refuses to open (access denied).</summary>
+    Public Sub Deny()
+        Run("mount", "-o remount,bind,nodev " & Port)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not edm.HasExited Then edm.Kill()
         socat.Kill()
-        Run("umount", Port)
+        Run("umount", "-l " & Port)
     End Sub
 
 End Class

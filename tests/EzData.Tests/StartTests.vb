@@ -8,7 +8,7 @@ Public Class StartTests
         Using app As New EzSaveProcess()
             Dim main As String = app.Window("^EzSave$")
             Assert.NotNull(main)
-            Assert.Equal(Color.Teal.ToArgb(), app.Pixel(main, 5, 5).ToArgb())
+            Assert.True(WaitFor(Function() app.Pixel(main, 5, 5).ToArgb() = Color.Teal.ToArgb()))
             Dim version As FileVersionInfo = FileVersionInfo.GetVersionInfo(Path.Combine(app.Folder, "EzSave.exe"))
             Assert.Equal("1.0.0", version.FileMajorPart & "." & version.FileMinorPart & "." & version.FileBuildPart)
         End Using
