@@ -1,7 +1,7 @@
 Imports EzData
 
 ''' <summary>
-''' Rules and error paths that the archive jobs rest on: Decomp's, and Pref's.
+''' Rules and error paths of reading archives: Decomp's, and Pref's.
 ''' </summary>
 Public Class RuleTests
 

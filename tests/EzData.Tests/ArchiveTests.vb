@@ -1,9 +1,9 @@
 Imports EzData
 
 ''' <summary>
-''' The jobs of the main menu and the archive screens, run as the program joins them.
+''' The main menu and the archive screens, run through the forms as a user works them.
 ''' </summary>
-Public Class ArchiveJobTests
+Public Class ArchiveTests
     Implements IDisposable
 
     ' frmMain keeps these beside the program, here the test host's folder: each test removes them.

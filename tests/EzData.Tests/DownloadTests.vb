@@ -2,10 +2,10 @@ Imports System.Globalization
 Imports EzData
 
 ''' <summary>
-''' Download from EDM with the instrument stand-in on a serial line, as the program joins the
+''' Download from EDM with the instrument stand-in on a serial line, through the program's own
 ''' screens: port detection, the EDM700 and the EDM900/VM1000 downloads, and the saving rules.
 ''' </summary>
-Public Class DownloadJobTests
+Public Class DownloadTests
     Implements IDisposable
 
     Private ReadOnly dialogs As New Dialogs
