@@ -125,7 +125,7 @@ Public Class frmDisplayFlights
     Catch ex As Exception
       ' Any failure returns "-1". This includes a flight with only one record, where last_data_str
       ' stays empty. "-1" is not empty, so the data form still opens.
-      AccurateDuration = CStr(-1)
+      AccurateDuration = "-1"
     End Try
   End Function
 
@@ -159,7 +159,7 @@ Public Class frmDisplayFlights
     sw_ver = VersionFormat(newDecomp.Get_SW_Version)
     eng_unit = newDecomp.Get_EngDeg
     oat_unit = newDecomp.Get_OATDeg
-    ff_unit = CStr(newDecomp.GetFUnit)
+    ff_unit = newDecomp.GetFUnit
 
     ' Add column names from first data string since those follow the specs
     data_str = newDecomp.ReadRecord

@@ -21,7 +21,7 @@ Public Class frmDownload900
     Private dataString As String = Nothing
     Private dataFile As FileStream
     Private dataBinaryWriter As BinaryWriter
-    Private telveriaFile As String = (Path.Combine(Application.StartupPath, "data.telveria"))
+    Private telveriaFile As String = Path.Combine(Application.StartupPath, "data.telveria")
     Private filePath As String = Nothing
     Private doneTransfer As Boolean = False
     Private negotiated As Boolean = True
@@ -88,15 +88,15 @@ Public Class frmDownload900
     Private Sub frmDownload900_Load(ByVal sender As System.Object, _
         ByVal e As System.EventArgs) Handles MyBase.Load
 
-        'initialize paramters
+        'initialize parameters
         Text = "Prot Name: " & portName & " - " & "Baud Rate: " & baudRate
 
         txtDataFolder.Text = modEzSave.folderString
 
         SerialPort1.PortName = portName    'use instrument info
 
-        'Set baret rate
-        SerialPort1.BaudRate = CInt("19200")
+        'Set baud rate
+        SerialPort1.BaudRate = 19200
 
         SerialPort1.Parity = IO.Ports.Parity.None
         SerialPort1.StopBits = IO.Ports.StopBits.One
@@ -284,7 +284,7 @@ Public Class frmDownload900
             lstStatus.SelectedIndex = lstStatus.Items.Add( _
                 "Received " & num & " bytes.")
             numThousand += 1
-        ElseIf (byteCount < 1000 And CStr(instrumentType) = 2) Then
+        ElseIf (byteCount < 1000 And instrumentType = CStr(Instrument_Type.VM1000)) Then
             lstStatus.SelectedIndex = lstStatus.Items.Add( _
                 "*")
 
@@ -348,9 +348,9 @@ Public Class frmDownload900
         Dim str As String = Nothing
 
         Select Case (instrumentType)
-            Case CStr(1)
+            Case CStr(Instrument_Type.EDM900)
                 str = "EDM "
-            Case CStr(2)
+            Case CStr(Instrument_Type.VM1000)
                 str = "VM "
         End Select
 
@@ -494,13 +494,12 @@ Public Class frmDownload900
     ''' </summary>
     Private Function FindBaudRateName(ByVal rate As String) As String
         Dim saRate As String() = System.Enum.GetNames(GetType(frmDownload900.BRate))
-        Dim str As String = rate
         Dim cnt As Integer = 0
         Dim result As String = Nothing
 
         For Each rateE As frmDownload900.BRate In System.Enum.GetValues(GetType(BRate))
 
-            If Convert.ToString(CInt(rateE)) = str Then
+            If Convert.ToString(CInt(rateE)) = rate Then
                 'gets the name of the enumeration and return it.
                 result = saRate(cnt)
 

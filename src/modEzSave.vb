@@ -432,8 +432,7 @@ Module modEzSave
         Loop
 
 
-        sPath = fileName
-        Return sPath
+        Return fileName
 
     End Function
 
