@@ -195,7 +195,7 @@ Public Class DownloadTests
     <Fact>
     Public Sub NegotiationFallsBackTo19200WhenTheInstrumentDoesNotTakeTheSpeed()
         Using New InstrumentOnLine("--model 930 --fixed-speed")
-            Dim download As New frmDownload900 With {.SetPortName = InstrumentOnLine.Port, .SetBaudRate = "115200", .settype = "1"}
+            Dim download As New frmDownload900 With {.SetPortName = InstrumentOnLine.Port, .SetBaudRate = "115200", .settype = CStr(Instrument_Type.EDM900)}
             download.TrackBar1.Value = 115200
             download.lblBaud.Text = "115200"
             download.Show()
